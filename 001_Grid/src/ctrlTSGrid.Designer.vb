@@ -47,7 +47,7 @@ Partial Class ctrlTSGrid
         Me.dg.Location = New System.Drawing.Point(0, 0)
         Me.dg.Name = "dg"
         Me.dg.ParentRowsVisible = False
-        Me.dg.ReadOnly = True
+        Me.dg.ReadOnly = False
         Me.dg.RowHeadersVisible = False
         Me.dg.Size = New System.Drawing.Size(344, 232)
         Me.dg.TabIndex = 0

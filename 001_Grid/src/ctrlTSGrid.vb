@@ -179,7 +179,7 @@ Public Class ctrlTSGrid
                 End If
                 ' A single calculated series switches the whole grid to elapsed Time instead of
                 ' Date.
-                If dataSeries.Origin = Adapter.SeriesDataOrigin.CALCULATED_TIME_SERIES Then
+                If dataSeries.Origin = Adapter.SeriesDataOrigin.Design Then
                     mblnShowDates = False
                 End If
 
@@ -260,9 +260,9 @@ Public Class ctrlTSGrid
             dc.ColumnName = dataSeries.Name
             dc.DataType = Type.GetType("System.Double")
 
-            ' Only USER_INPUT columns are writable, matching MapTableToData, which writes back
+            ' Only Observed columns are writable, matching MapTableToData, which writes back
             ' only those series.
-            If dataSeries.Origin = Adapter.SeriesDataOrigin.USER_INPUT Then
+            If dataSeries.Origin = Adapter.SeriesDataOrigin.Observed Then
                 dc.ReadOnly = False
             Else
                 dc.ReadOnly = True
@@ -275,7 +275,7 @@ Public Class ctrlTSGrid
                 .MappingName = dc.ColumnName
                 ''Datagridview precision column formatting
 
-                If dataSeries.SeriesType = Adapter.SeriesType.STAGE Or dataSeries.SeriesType = Adapter.SeriesType.GATE_OPENING Or dataSeries.SeriesType = Adapter.SeriesType.ELEVATION Then
+                If dataSeries.SeriesType = Adapter.SeriesType.WaterLevel Then
                     ''Stage Format
                     .Format = mSeriesPrecision
                 ElseIf dataSeries.SeriesType = Adapter.SeriesType.FLOW Then
@@ -375,12 +375,12 @@ Public Class ctrlTSGrid
 
 
 
-            ' Row i is written to List(i). Every USER_INPUT list must have at least as many points
+            ' Row i is written to List(i). Every Observed list must have at least as many points
             ' as the table has rows.
             For index = 0 To dtData.Rows.Count - 1
                 dr = dtData.Rows(CInt(index))
                 For Each dataSeries In arrDataSeries
-                    If dataSeries.Origin = Adapter.SeriesDataOrigin.USER_INPUT Then
+                    If dataSeries.Origin = Adapter.SeriesDataOrigin.Observed Then
                         'Need to check for Negative numbers
                         If dr(dataSeries.Name) < 0 Then
                             ' The clamp is also written into the table, so the grid shows 0 after

@@ -1,0 +1,22 @@
+Imports System.IO
+Imports Example
+Imports Xunit
+
+Public Class ExampleTests
+    <Fact>
+    Public Sub ShowsTheDesignRainfallAndTheReturnPeriodOfTheEditedObservedRainfall()
+        Using form As New frmExample(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ddf.csv"), 100)
+            form.Show()
+            Dim table = CType(CType(form.Grid.Controls("dg"), DataGrid).DataSource, DataTable)
+            Assert.Equal(24, table.Rows.Count)
+            Assert.Equal(100.4, table.Rows.Cast(Of DataRow).Sum(Function(r) CDbl(r("Design rainfall"))), 6)
+
+            form.ApplyEdits(Nothing, EventArgs.Empty)
+            Assert.EndsWith(": 100 year return period", form.lblResult.Text)
+
+            table.Rows(0)("Observed rainfall") = 500
+            form.ApplyEdits(Nothing, EventArgs.Empty)
+            Assert.Contains("lies outside the range", form.lblResult.Text)
+        End Using
+    End Sub
+End Class
