@@ -2,10 +2,11 @@ Imports System.Globalization
 Imports System.IO
 Imports Adapter
 Imports DDF2013
+Imports GraphControl
 
 ''' <summary>
 ''' The example program: a design rainfall from the depth grid in ddf.csv and an editable observed
-''' copy of it, shown in a ctrlTSGrid.
+''' copy of it, shown in a ctrlTSGrid and, under it, in a graph.
 ''' </summary>
 Public Class frmExample
     Inherits Form
@@ -15,6 +16,9 @@ Public Class frmExample
     Private ReadOnly mObserved As DataSeries
     Public ReadOnly Grid As New Grid.ctrlTSGrid With {.Dock = DockStyle.Top, .Height = 260}
     Public ReadOnly lblResult As New Label With {.AutoSize = True, .Padding = New Padding(0, 6, 0, 0)}
+    Public ReadOnly pbGraph As New PictureBox With {.Dock = DockStyle.Fill}
+    Public ReadOnly Graph As New cGraph
+    Private ReadOnly mSeriesGraph As New cDataSeriesGraph With {.Graph = Graph}
 
     Public Shared Sub Main(ByVal args As String())
         Dim returnPeriod As Double = If(args.Length > 0, Double.Parse(args(0), CultureInfo.InvariantCulture), 100)
@@ -39,8 +43,9 @@ Public Class frmExample
         Size = New Size(720, 640)
         Dim btnApply As New Button With {.Text = "Apply edits", .AutoSize = True}
         AddHandler btnApply.Click, AddressOf ApplyEdits
-        Dim bar As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 32}
+        Dim bar As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 32, .WrapContents = False}
         bar.Controls.AddRange(New Control() {btnApply, lblResult})
+        Controls.Add(pbGraph)
         Controls.Add(Grid)
         Controls.Add(bar)
 
@@ -49,6 +54,25 @@ Public Class frmExample
         Grid.UnbindTable()
         Grid.UpdateTable(Precision.GRID_AND_REPORT_FORMAT, Precision.GRID_AND_REPORT_FORMAT_PLOTSCALE_FLOW)
         Grid.BindTable()
+
+        Graph.Initialise(New Bitmap(1, 1))
+        Graph.GraphTitle = Text
+        mSeriesGraph.Initialise()
+        mSeriesGraph.AddSeries(design)
+        mSeriesGraph.AddSeries(mObserved)
+        AddHandler pbGraph.Resize, Sub() DrawGraph()
+        AddHandler Load, Sub() DrawGraph()
+    End Sub
+
+    ''' <summary>
+    ''' Draws the graph again at the size of its picture box, with the axis ranges worked out anew.
+    ''' </summary>
+    Public Sub DrawGraph()
+        If pbGraph.Width < 1 Or pbGraph.Height < 1 Then Return
+        Dim bmp As New Bitmap(pbGraph.Width, pbGraph.Height)
+        Graph.CalculateAutoInfo()
+        Graph.Redraw(bmp)
+        pbGraph.Image = bmp
     End Sub
 
     ''' <summary>
@@ -67,6 +91,8 @@ Public Class frmExample
     Public Sub ApplyEdits(ByVal sender As Object, ByVal e As EventArgs)
         Grid.MapTableToData()
         Grid.Refresh()
+        mSeriesGraph.UpdateDataSeries(mObserved.Name, mObserved)
+        DrawGraph()
         Try
             Dim years As Double = mCalc.ReturnPeriodFromMatrix(mRainfall, mObserved.Duration, mObserved.TotalValue, 0, 0)
             lblResult.Text = String.Format("Observed {0:0.0} mm in {1} hours: {2:0.#} year return period", mObserved.TotalValue, mObserved.Duration, years)

@@ -4,7 +4,7 @@ Imports Xunit
 
 Public Class ExampleTests
     <Fact>
-    Public Sub ShowsTheDesignRainfallAndTheReturnPeriodOfTheEditedObservedRainfall()
+    Public Sub ShowsTheRainfallsInTheGridAndGraphAndTheReturnPeriodOfTheEditedObservedRainfall()
         Using form As New frmExample(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ddf.csv"), 100)
             form.Show()
             Dim table = CType(CType(form.Grid.Controls("dg"), DataGrid).DataSource, DataTable)
@@ -17,6 +17,9 @@ Public Class ExampleTests
             table.Rows(0)("Observed rainfall") = 500
             form.ApplyEdits(Nothing, EventArgs.Empty)
             Assert.Contains("lies outside the range", form.lblResult.Text)
+            ' the graph under the grid is drawn again from the edited series
+            Assert.NotNull(form.pbGraph.Image)
+            Assert.Equal(500.0, form.Graph.Y1Axis.Max)
         End Using
     End Sub
 End Class

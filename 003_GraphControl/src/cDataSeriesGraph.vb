@@ -59,7 +59,7 @@ Public Class cDataSeriesGraph
             End If
 
             Select Case series.SeriesType
-                Case SeriesType.Area, SeriesType.Column
+                Case SeriesType.Rainfall, SeriesType.AntecedentRainfall
                     .SeriesDrawStyle = SeriesStyle.Bar
                 Case Else
                     .SeriesDrawStyle = SeriesStyle.Line
@@ -127,7 +127,7 @@ Public Class cDataSeriesGraph
     End Sub
 
     Public Sub UpdateDataSeries(ByVal index As Integer, ByVal series As ISeries)
-        Dim graphSeries As cGraphSeries = mGraph.Item(index)
+        Dim graphSeries As cGraphSeries = mGraph.GraphSeries(index)
         graphSeries.SeriesName = series.Name
         UpdateGraphSeries(graphSeries, series)
 
@@ -135,7 +135,7 @@ Public Class cDataSeriesGraph
     End Sub
 
     Public Sub UpdateDataSeries(ByVal name As String, ByVal series As ISeries)
-        Dim graphSeries As cGraphSeries = mGraph.Item(name)
+        Dim graphSeries As cGraphSeries = mGraph.GraphSeries(name)
         Dim graphIndex As Integer = mGraph.GraphSeries.IndexOf(graphSeries)
 
         UpdateGraphSeries(graphSeries, series)
@@ -205,12 +205,12 @@ Public Class cDataSeriesGraph
 
         For Each s As SeriesType In mTypes
             Select Case s
-                Case SeriesType.Area : rainfall = True
-                Case SeriesType.Line : Flow = True
-                Case SeriesType.Column : rainfall2 = True
-                Case SeriesType.PE : PE = True
-                Case SeriesType.units : bar = True
-                Case SeriesType.level : Level = True
+                Case SeriesType.Rainfall : rainfall = True
+                Case SeriesType.Flow : Flow = True
+                Case SeriesType.AntecedentRainfall : rainfall2 = True
+                Case SeriesType.Evaporation : PE = True
+                Case SeriesType.SoilMoisture : bar = True
+                Case SeriesType.WaterLevel : Level = True
             End Select
         Next
 
@@ -281,16 +281,16 @@ Public Class cDataSeriesGraph
         For Each graphSeries In mGraph.GraphSeries
             ' Level series have no case here, so they keep whatever axis they already had.
             Select Case mTypes(index)
-                Case SeriesType.Area, SeriesType.Column
+                Case SeriesType.Rainfall, SeriesType.AntecedentRainfall
                     graphSeries.SeriesYAxis = YAxisSetting.Y1
                     y1Title = ""
-                Case SeriesType.Line
+                Case SeriesType.Flow
                     If rainfall = True Or rainfall2 = True Or PE = True Or bar = True Then
                         graphSeries.SeriesYAxis = YAxisSetting.Y2 'secondary axis
                     Else
                         graphSeries.SeriesYAxis = YAxisSetting.Y1 'primary axis
                     End If
-                Case SeriesType.PE
+                Case SeriesType.Evaporation
                     ' PE moves to Y2 only when there is no flow and rainfall or units occupy Y1.
                     ' With flow present, PE stays on Y1 next to rainfall.
                     If (rainfall = True Or rainfall2 = True Or bar = True) And Flow = False Then
@@ -298,7 +298,7 @@ Public Class cDataSeriesGraph
                     Else
                         graphSeries.SeriesYAxis = YAxisSetting.Y1 'primary axis
                     End If
-                Case SeriesType.units
+                Case SeriesType.SoilMoisture
                     If (rainfall = True Or rainfall2 = True) And Flow = False Then
                         graphSeries.SeriesYAxis = YAxisSetting.Y2 'secondary axis
                     Else
@@ -329,9 +329,9 @@ Public Class cDataSeriesGraph
         Dim brush As Brush = New SolidBrush(Color.Transparent)
         Dim graphArray As ArrayList
         If mGraph.XAxis.DateAxis Then
-            graphArray = mGraph.Item(1).SeriesXDates
+            graphArray = mGraph.GraphSeries(1).SeriesXDates
         Else
-            graphArray = mGraph.Item(1).SeriesXData2
+            graphArray = mGraph.GraphSeries(1).SeriesXData2
         End If
 
         'If mBFR1 And mBFR2 are within scale then plot them

@@ -125,8 +125,8 @@ Public Class cGraph
         mGraphics.Flush() ' clear the drawing surface
         ' SetBorders needs to know the size of the fonts, which are only sized later
         ' this is solved by measuring with the minimum font size at first.
-        SetBorders(bmp)
         SetDefaults()
+        SetBorders(bmp)
     End Sub
 
     ''' <summary>

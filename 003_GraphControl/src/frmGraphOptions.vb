@@ -388,7 +388,7 @@ Public Class frmGraphOptions
 
         If selected >= 0 Then
             'get the series object with this index
-            mGraphSeries = mGraph.Item(selected)
+            mGraphSeries = mGraph.GraphSeries(selected)
             'get series data from new series object
             Me.GetSeriesDataToForm()
         End If
