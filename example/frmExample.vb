@@ -43,8 +43,12 @@ Public Class frmExample
         Size = New Size(720, 640)
         Dim btnApply As New Button With {.Text = "Apply edits", .AutoSize = True}
         AddHandler btnApply.Click, AddressOf ApplyEdits
+        Dim btnOptions As New Button With {.Text = "Graph options…", .AutoSize = True}
+        AddHandler btnOptions.Click, AddressOf ShowGraphOptions
+        Dim btnLegend As New Button With {.Text = "Legend…", .AutoSize = True}
+        AddHandler btnLegend.Click, AddressOf ShowLegend
         Dim bar As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 32, .WrapContents = False}
-        bar.Controls.AddRange(New Control() {btnApply, lblResult})
+        bar.Controls.AddRange(New Control() {btnApply, btnOptions, btnLegend, lblResult})
         Controls.Add(pbGraph)
         Controls.Add(Grid)
         Controls.Add(bar)
@@ -99,5 +103,17 @@ Public Class frmExample
         Catch ex As RainfallException
             lblResult.Text = ex.Message
         End Try
+    End Sub
+
+    Public Sub ShowGraphOptions(ByVal sender As Object, ByVal e As EventArgs)
+        Using options As New frmGraphOptions
+            If options.LoadForm(Graph) Then DrawGraph()
+        End Using
+    End Sub
+
+    Public Sub ShowLegend(ByVal sender As Object, ByVal e As EventArgs)
+        Dim legend As New frmLegend
+        legend.LoadForm(Graph)
+        legend.Show(Me)
     End Sub
 End Class

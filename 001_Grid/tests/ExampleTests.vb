@@ -2,6 +2,9 @@ Imports System.IO
 Imports Example
 Imports Xunit
 
+' WinForms runs on one thread: the test classes take turns.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class ExampleTests
     <Fact>
     Public Sub ShowsTheRainfallsInTheGridAndGraphAndTheReturnPeriodOfTheEditedObservedRainfall()

@@ -251,6 +251,7 @@ Public Class frmGraphOptions
             Me.lblAxisLabels.Text = "Labels"
             'invert is available for y axes
             Me.chkInvert.Visible = True
+            Me.chkInvert.Enabled = True
             Me.chkInvert.Checked = CBool(mAxis.Invert)
             Me.chkInvert.Text = "Invert axis?"
         End If
