@@ -59,6 +59,7 @@ Public Class frmExample
         Grid.UpdateTable(Precision.GRID_AND_REPORT_FORMAT, Precision.GRID_AND_REPORT_FORMAT_PLOTSCALE_FLOW)
         Grid.BindTable()
 
+        ' the graph's defaults; DrawGraph gives it the picture box's bitmap
         Graph.Initialise(New Bitmap(1, 1))
         Graph.GraphTitle = Text
         mSeriesGraph.Initialise()
