@@ -80,15 +80,19 @@ Public Class ctrlTSGridTests
 
     <Fact>
     Public Sub FixedDatesSetTheRows()
+        ' Half-hour steps: the rows step by a fraction of an hour.
+        Dim a As New DataSeries("A", SeriesDataOrigin.Observed, SeriesType.Rainfall, mStart, 0.5) With {.HasDateData = True}
+        a.PopulateDataSeriesFrom({1.0, 2}.ToList())
+        Dim b As New DataSeries("B", SeriesDataOrigin.Observed, SeriesType.Rainfall, mStart.AddHours(0.5), 0.5) With {.HasDateData = True}
+        b.PopulateDataSeriesFrom({5.0}.ToList())
         mGrid.FixedDates = True
-        mGrid.StartDate = mStart.AddHours(-1)
-        mGrid.EndDate = mStart.AddHours(3)
-        Show(Series("A", SeriesDataOrigin.Observed, SeriesType.Rainfall, mStart, 1, 2),
-             Series("B", SeriesDataOrigin.Observed, SeriesType.Rainfall, mStart.AddHours(1), 5))
+        mGrid.StartDate = mStart.AddHours(-0.5)
+        mGrid.EndDate = mStart.AddHours(1.5)
+        Show(a, b)
 
         Assert.Equal("Date", Styles()(0).MappingName)
-        Assert.Equal(5, Table.Rows.Count)
-        Assert.Equal(mStart.AddHours(-1), Table.Rows(0)("Date"))
+        Assert.Equal({-0.5, 0, 0.5, 1, 1.5}.Select(Function(h) mStart.AddHours(h)),
+                     Table.Rows.Cast(Of DataRow).Select(Function(r) CDate(r("Date"))))
         Assert.Equal({0.0, 1, 2, 0, 0}, Table.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("A"))))
         Assert.Equal({0.0, 0, 5, 0, 0}, Table.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("B"))))
     End Sub
