@@ -20,10 +20,11 @@ Public Class ctrlTSGrid
     Public Event CurrentCellChanged(e As EventArgs)
     Private gDateTimeFormat As String = "dd-MMM-yyyy HH:mm"
     Private arrDataSeries As ArrayList
-    Private dtData As DataTable
+    Private dtData As New DataTable
     Private mGridTableStyle As DataGridTableStyle ' the data grid table style
     Private mTxtBoxCol As DataGridTextBoxColumn ' a column style
     Private mblnShowDates As Boolean ' if show all dates true
+    Private mblnFixedDateRows As Boolean ' if rows step from StartDate by the series' time step
     ''' <summary>
     ''' StartDate and EndDate are used only when this is True, and take effect at the next
     ''' MapDataToTable.
@@ -292,7 +293,8 @@ Public Class ctrlTSGrid
             mGridTableStyle.GridColumnStyles.Add(mTxtBoxCol)
         Next
 
-        If mFixedDates And blnAllSeriesHaveSameTimeStep Then
+        mblnFixedDateRows = mFixedDates And blnAllSeriesHaveSameTimeStep And dTimeStep > 0
+        If mblnFixedDateRows Then
             'Start with fixed dates
             Dim intMaxIntervals As Integer = CInt(DateDiff(DateInterval.Hour, mStartDate, mEndDate) / dTimeStep)
 
@@ -340,9 +342,8 @@ Public Class ctrlTSGrid
                     If Not dataSeries.List Is Nothing Then
                         If index < dataSeries.List.Count Then
 
-                            ' Bounds are exclusive here, unlike the inclusive check in the
-                            ' fixed-date branch, so points exactly at StartDate or EndDate stay 0.
-                            If Not mFixedDates Or (dataSeries.List(index).DateTime > mStartDate And dataSeries.List(index).DateTime < mEndDate) Then
+                            ' Bounds are inclusive, as in the fixed-date branch.
+                            If Not mFixedDates Or (dataSeries.List(index).DateTime >= mStartDate And dataSeries.List(index).DateTime <= mEndDate) Then
 
                                 dr.Item(dataSeries.Name) = dataSeries.List(index).Value
                                 If mblnShowDates Then
@@ -375,19 +376,23 @@ Public Class ctrlTSGrid
 
 
 
-            ' Row i is written to List(i). Every Observed list must have at least as many points
-            ' as the table has rows.
+            ' A fixed date row is written to the point at its date, any other row i to List(i). A
+            ' row that showed no point of a series writes nothing back to it.
             For index = 0 To dtData.Rows.Count - 1
                 dr = dtData.Rows(CInt(index))
                 For Each dataSeries In arrDataSeries
                     If dataSeries.Origin = Adapter.SeriesDataOrigin.Observed Then
-                        'Need to check for Negative numbers
-                        If dr(dataSeries.Name) < 0 Then
+                        Dim i As Integer = CInt(index)
+                        If mblnFixedDateRows Then i = dataSeries.GetIndexOfDate(DateAdd(DateInterval.Hour, index * dataSeries.Timestep, mStartDate))
+                        If i < 0 Or i >= dataSeries.List.Count Then Continue For
+                        If Not mblnFixedDateRows And mFixedDates And (dataSeries.List(i).DateTime < mStartDate Or dataSeries.List(i).DateTime > mEndDate) Then Continue For
+                        'Need to check for Negative numbers or a cleared cell
+                        If IsDBNull(dr(dataSeries.Name)) OrElse dr(dataSeries.Name) < 0 Then
                             ' The clamp is also written into the table, so the grid shows 0 after
                             ' this.
                             dr(dataSeries.Name) = 0
                         End If
-                        dataSeries.List(CInt(index)).Value = CDbl(dr(dataSeries.Name))
+                        dataSeries.List(i).Value = CDbl(dr(dataSeries.Name))
                     End If
                 Next
             Next

@@ -95,6 +95,16 @@ Public Class ctrlTSGridTests
                      Table.Rows.Cast(Of DataRow).Select(Function(r) CDate(r("Date"))))
         Assert.Equal({0.0, 1, 2, 0, 0}, Table.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("A"))))
         Assert.Equal({0.0, 0, 5, 0, 0}, Table.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("B"))))
+
+        ' An edit goes to the point at the row's date, and rows without a point write nothing.
+        Table.Rows(2)("B") = 6
+        mGrid.MapTableToData()
+        Assert.Equal({1.0, 2}, a.ValueList)
+        Assert.Equal({6.0}, b.ValueList)
+
+        mGrid.DeleteDataSeries("B")
+        mGrid.DeleteDataSeries(0)
+        Assert.Equal(0, Table.Rows.Count)
     End Sub
 
     <Fact>
@@ -119,6 +129,7 @@ Public Class ctrlTSGridTests
         Show(observed, modelled)
         Assert.True(Table.Columns("Flow").ReadOnly)
         Table.Rows(0)("Rain") = -3
+        Table.Rows(2)("Rain") = DBNull.Value
         ' Typed into the grid: the observed column takes the edit, the modelled one does not.
         For Each column In {1, 2}
             Dim style = CType(Styles()(column), DataGridTextBoxColumn)
@@ -129,7 +140,7 @@ Public Class ctrlTSGridTests
 
         mGrid.MapTableToData()
 
-        Assert.Equal({0.0, 7.5, 3}, observed.ValueList)
+        Assert.Equal({0.0, 7.5, 0}, observed.ValueList)
         Assert.Equal(0.0, Table.Rows(0)("Rain"))
         Assert.Equal({4.0, 5, 6}, modelled.ValueList)
     End Sub
@@ -140,6 +151,11 @@ Public Class ctrlTSGridTests
 
     <Fact>
     Public Sub CopyPutsTheSelectedRowsOnTheClipboard()
+        ' Before any table is built the menu opens, with Copy disabled.
+        mGrid.mnuContext.Show(mGrid, Point.Empty)
+        Assert.False(MenuItem("CopyToolStripMenuItem").Enabled)
+        mGrid.mnuContext.Close()
+
         Show(Series("A", SeriesDataOrigin.Observed, SeriesType.Rainfall, mStart, 1, 2, 3))
         mGrid.mnuContext.Show(mGrid, Point.Empty)
         Assert.False(MenuItem("CopyToolStripMenuItem").Enabled)
