@@ -14,8 +14,8 @@ Module GraphicCalcs
         y = rec.Top
         x = rec.Left
         a = CSng(Math.Sqrt(Math.Pow(x, 2) + Math.Pow(y, 2)))
-        t = CSng(a * Math.Sin(System.Math.Asin(y / a) - angle_radians))
-        x = CSng(a * Math.Cos(System.Math.Acos(x / a) - angle_radians))
+        t = CSng(a * Math.Sin(System.Math.Atan2(y, x) - angle_radians))
+        x = CSng(a * Math.Cos(System.Math.Atan2(y, x) - angle_radians))
         y = t
 
         ' CInt rounds each coordinate to the nearest integer.
@@ -30,8 +30,8 @@ Module GraphicCalcs
         y = rec.Top
         x = rec.Left
         a = CSng(Math.Sqrt(Math.Pow(x, 2) + Math.Pow(y, 2)))
-        t = CSng(a * Math.Sin(System.Math.Asin(y / a) - angle_radians))
-        x = CSng(a * Math.Cos(System.Math.Acos(x / a) - angle_radians))
+        t = CSng(a * Math.Sin(System.Math.Atan2(y, x) - angle_radians))
+        x = CSng(a * Math.Cos(System.Math.Atan2(y, x) - angle_radians))
         y = t
 
         Return New RectangleF(x, y, rec.Width, rec.Height)

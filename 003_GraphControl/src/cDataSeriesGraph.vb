@@ -364,6 +364,7 @@ Public Class cDataSeriesGraph
         'Draw the T0 line if exists
         If mT0Line <> Double.MinValue AndAlso (graphArray.Item(mT0Line) >= mGraph.XAxis.Min _
                 And graphArray.Item(mT0Line) <= mGraph.XAxis.Max) Then
+            pen.Dispose() : brush.Dispose()
             pen = New Pen(Color.DarkBlue, 2)
             pen.DashStyle = Drawing2D.DashStyle.Dot
             brush = New SolidBrush(mGraph.XAxis.LabelColour)
@@ -376,6 +377,7 @@ Public Class cDataSeriesGraph
         'Draw the BF0 line if exists
         If mBF0Val <> Double.MinValue _
                 AndAlso (mBF0Val >= mGraph.Y2Axis.Min And mBF0Val <= mGraph.Y2Axis.Max) Then
+            pen.Dispose() : brush.Dispose()
             pen = New Pen(Color.DarkBlue, 2)
             pen.DashStyle = Drawing2D.DashStyle.Dot
             brush = New SolidBrush(Color.Gray)
@@ -384,6 +386,7 @@ Public Class cDataSeriesGraph
                             mGraph.ScaleXPoint(mGraph.XAxis.Max),
                             mGraph.ScaleYPoint(mBF0Val, mGraph.Y2Axis))
         End If
+        pen.Dispose() : brush.Dispose()
     End Sub
 
     Public Property Graph() As cGraph

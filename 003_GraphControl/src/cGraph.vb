@@ -137,6 +137,7 @@ Public Class cGraph
     Public Overridable Sub Redraw(ByRef bmp As Bitmap)
         ' Axis ranges are not recomputed here; they come from the last CalculateAutoInfo or from
         ' manual settings. Fonts are resized, because Draw calls SetScales.
+        If Not mGraphics Is Nothing Then mGraphics.Dispose()
         mGraphics = Graphics.FromImage(bmp) ' assign drawing surface
         mGraphics.Flush() ' clear the drawing surface
         SetBorders(bmp)
@@ -368,9 +369,9 @@ Public Class cGraph
             Next
         End If
         If mY2Axis.TitleAutoFont = True Then
-            mY2Axis.TitleFont = New Font("Arial", mMinimumFontSize, FontStyle.Regular)
+            mY2Axis.TitleFont = New Font(mY2Axis.TitleFont.FontFamily, mMinimumFontSize, mY2Axis.TitleFont.Style)
             For u = mMinimumFontSize To mGraphTitleFont.Size
-                myFont = New Font("Arial", u, FontStyle.Bold)
+                myFont = New Font(mY2Axis.TitleFont.FontFamily, u, mY2Axis.TitleFont.Style)
                 mySize = mGraphics.MeasureString(mY2Axis.AxisTitle, myFont)
                 If mySize.Height < mGraphRight / 2 And _
                                mySize.Width < mGraphHeight Then
@@ -676,6 +677,8 @@ Public Class cGraph
                     axis = mY2Axis
                 End If
 
+                ' A series with no point in the X range leaves points empty and draws no line.
+                points = Nothing
                 ' if the series is a line or a bar series
                 If currentSeries.SeriesDrawStyle = SeriesStyle.Line Then
 
@@ -876,7 +879,7 @@ Public Class cGraph
             For n = 0 To mXAxis.NumLabels - 1
                 LabelVal = Format(mXAxis.Min + (labelInterval * n), "0")
                 LabelSize = mGraphics.MeasureString(LabelVal, mXAxis.LabelFont)
-                mGraphics.DrawString(LabelVal, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), mGraphLeft + (LabelSpacing * n) - (LabelSize.Width / 2), (mGraphTop + mGraphHeight) + (mGraphTop / 4) - (LabelSize.Height / 2))
+                mGraphics.DrawString(LabelVal, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), mGraphLeft + (LabelSpacing * n) - (LabelSize.Width / 2), (mGraphTop + mGraphHeight) + (mGraphBottom / 4) - (LabelSize.Height / 2))
             Next
         Else ' The Date based case
             Dim DateStart As Date = Date.FromOADate(mXAxis.Min) ' starter date
@@ -1106,7 +1109,7 @@ Public Class cGraph
             LabelVal = Format(mXAxis.Min + (labelInterval * n), "0")
 
             LabelSize = mGraphics.MeasureString(LabelVal, mXAxis.LabelFont)
-            mGraphics.DrawString(LabelVal, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), mGraphLeft + (TickSpacing * n) - (LabelSize.Width / 2), (mGraphTop + mGraphHeight) + (mGraphTop / 4) - (LabelSize.Height / 2))
+            mGraphics.DrawString(LabelVal, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), mGraphLeft + (TickSpacing * n) - (LabelSize.Width / 2), (mGraphTop + mGraphHeight) + (mGraphBottom / 4) - (LabelSize.Height / 2))
         Next
 
     End Sub
@@ -1457,7 +1460,7 @@ Public Class cGraph
                 LegendBox = New RectangleF(symbolLabelLeft, symbolLabelTop, symbolLabelWidth, height)
 
                 ' now draw the legend text
-                If (graphSeries.ShowLines = True) Then
+                If (graphSeries.ShowLines = True Or graphSeries.ShowSymbols = True) Then
                     mGraphics.DrawString(CStr(mLegendInfo.Item(i)), mLegendFont, New SolidBrush(mLegendTextColour), LegendBox, legendFormat)
                 End If
 
@@ -1839,8 +1842,13 @@ Public Class cGraph
             If (arrX.Item(i) >= mXAxis.Min And arrX.Item(i) <= mXAxis.Max) Then
                 ' draw the symbol in the middle of the histogram bar
                 If i = arrY.Count - 1 Then
-                    ' this is the last bar, so use the width of the previous bar
-                    LineX = ScaleXPoint(arrX.Item(i) + ((arrX.Item(i) - arrX.Item(i - 1)) / 2))
+                    ' this is the last bar, so use the width of the previous bar; a single bar
+                    ' runs to the axis Max, as in DrawHist
+                    If i = 0 Then
+                        LineX = ScaleXPoint(arrX.Item(i) + ((mXAxis.Max - arrX.Item(i)) / 2))
+                    Else
+                        LineX = ScaleXPoint(arrX.Item(i) + ((arrX.Item(i) - arrX.Item(i - 1)) / 2))
+                    End If
                     LineY = ScaleYPoint(arrY.Item(i), axis)
 
                     ' draw the symbol

@@ -18,8 +18,9 @@ Public Class frmGraphOptions
         InitialiseChecks()
         GetDataToForm()
         mInitialising = False
+        ' True after OK only; Cancel and the close box leave mCancelled set.
+        mCancelled = True
         Me.ShowDialog()
-        ' True after OK. Cancel sets mCancelled.
         Return Not mCancelled
     End Function
 
@@ -128,8 +129,8 @@ Public Class frmGraphOptions
             .LegendAtSide = Me.chkLegendAtSide.Checked
             .LegendBorder = Me.chkLegendBorder.Checked
 
-            'series data
-            Me.GetFormToSeriesData()
+            'series data, when there is a series
+            If Not mGraphSeries Is Nothing Then Me.GetFormToSeriesData()
             'axes
             Me.GetFormToAxisData()
         End With 'graph
@@ -247,6 +248,7 @@ Public Class frmGraphOptions
             Me.txtAxisMax.Text = CStr(mAxis.Max)
             Me.txtAxisMin.Text = CStr(mAxis.Min)
             Me.txtAxisTicks.Text = CStr(mAxis.NumTicks)
+            Me.txtAxisLabels.Text = CStr(mAxis.NumLabels)
             Me.lblAxisTicks.Text = "Ticks"
             Me.lblAxisLabels.Text = "Labels"
             'invert is available for y axes
@@ -281,43 +283,48 @@ Public Class frmGraphOptions
         ' AutoAxis is saved first. Max and Min are still written when it is set.
         mAxis.AutoAxis = Me.chkAxisAuto.Checked
 
-        If XAxis Then
-            ' Text that is not a date leaves Max or Min unchanged. Under the day scale the text
-            ' carries no time, so saving drops the time of day. An OADate of n.75 (18:00) comes
-            ' back as n.0.
-            If IsDate(Me.txtAxisMax.Text) Then
-                mAxis.Max = CDate(Me.txtAxisMax.Text).ToOADate
-            End If
-            If IsDate(Me.txtAxisMin.Text) Then
-                mAxis.Min = CDate(Me.txtAxisMin.Text).ToOADate
-            End If
-            'set tick types
-            If Me.chkAxisAutoTicks.Checked Then
-                mAxis.AutoTicks = True
-            Else
-                mAxis.AutoTicks = False
-                mAxis.TickEvery = CInt(Me.txtAxisTicks.Text)
-                mAxis.LabelEvery = CInt(Me.txtAxisLabels.Text)
-            End If
+        Try
+            If XAxis Then
+                ' Text that is not a date leaves Max or Min unchanged. Under the day scale the text
+                ' carries no time, so saving drops the time of day. An OADate of n.75 (18:00) comes
+                ' back as n.0.
+                If IsDate(Me.txtAxisMax.Text) Then
+                    mAxis.Max = CDate(Me.txtAxisMax.Text).ToOADate
+                End If
+                If IsDate(Me.txtAxisMin.Text) Then
+                    mAxis.Min = CDate(Me.txtAxisMin.Text).ToOADate
+                End If
+                'set tick types
+                If Me.chkAxisAutoTicks.Checked Then
+                    mAxis.AutoTicks = True
+                Else
+                    mAxis.AutoTicks = False
+                    mAxis.TickEvery = CInt(Me.txtAxisTicks.Text)
+                    mAxis.LabelEvery = CInt(Me.txtAxisLabels.Text)
+                End If
 
-        Else
-            ' CDbl and CInt raise InvalidCastException on text that is not a number. CInt rounds
-            ' to even, so "2.5" gives 2 and "3.5" gives 4.
-            mAxis.Max = CDbl(Me.txtAxisMax.Text)
-            mAxis.Min = CDbl(Me.txtAxisMin.Text)
-            If Me.chkAxisAutoTicks.Checked Then
-                mAxis.AutoTicks = True
             Else
-                mAxis.AutoTicks = False
-                mAxis.NumTicks = CInt(Me.txtAxisTicks.Text)
-                mAxis.Numlabels = CInt(Me.txtAxisLabels.Text)
-            End If
+                ' CDbl and CInt raise InvalidCastException on text that is not a number. It is
+                ' reported below, and that box and the ones after it are not saved. CInt rounds to
+                ' even, so "2.5" gives 2 and "3.5" gives 4.
+                mAxis.Max = CDbl(Me.txtAxisMax.Text)
+                mAxis.Min = CDbl(Me.txtAxisMin.Text)
+                If Me.chkAxisAutoTicks.Checked Then
+                    mAxis.AutoTicks = True
+                Else
+                    mAxis.AutoTicks = False
+                    mAxis.NumTicks = CInt(Me.txtAxisTicks.Text)
+                    mAxis.Numlabels = CInt(Me.txtAxisLabels.Text)
+                End If
 
-            'invert
-            If mAxis.GetType Is mGraph.Y1Axis.GetType Then
-                mAxis.Invert = Me.chkInvert.Checked
+                'invert
+                If mAxis.GetType Is mGraph.Y1Axis.GetType Then
+                    mAxis.Invert = Me.chkInvert.Checked
+                End If
             End If
-        End If
+        Catch ex As InvalidCastException
+            MessageBox.Show(ex.Message, Me.Text)
+        End Try
 
         'set axis options
         mAxis.AxisTitle = Me.txtAxisTitle.Text
@@ -449,8 +456,10 @@ Public Class frmGraphOptions
             ElseIf selection = 2 Then
                 mAxis = mGraph.Y2Axis
             End If
-            'then copy to form
+            'then copy to form; setting chkInvert while loading must not save the form into the axis
+            mInitialising = True
             Me.GetAxisDataToForm()
+            mInitialising = False
         End If
     End Sub
 

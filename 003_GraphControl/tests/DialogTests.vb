@@ -42,6 +42,7 @@ Public Class DialogTests
     <Fact>
     Public Sub GraphOptionsWritesBackTheEditedSettingsOnOK()
         Dim dateText, numberText As String
+        Dim xTitle = mGraph.XAxis.AxisTitle, y1Labels = mGraph.Y1Axis.NumLabels
         Dim options As New frmGraphOptions
         AddHandler options.Shown,
             Sub()
@@ -77,6 +78,8 @@ Public Class DialogTests
                 Find(Of CheckBox)(options, "chkInvert").Checked = True
                 Find(Of ComboBox)(options, "cboAxis").SelectedIndex = 2
                 Find(Of TextBox)(options, "txtAxisTitle").Text = "Y2 title"
+                ' back to the date X axis from a Y axis that is not inverted
+                Find(Of ComboBox)(options, "cboAxis").SelectedIndex = 0
                 Find(Of Button)(options, "btnOK").PerformClick()
             End Sub
 
@@ -99,8 +102,8 @@ Public Class DialogTests
         Assert.True(mGraph.XAxis.DateAxis)
         Assert.Equal(New Date(2020, 1, 4).ToOADate(), mGraph.XAxis.Max)
         Assert.Equal({False, False, True}, {mGraph.Y1Axis.AutoAxis, mGraph.Y1Axis.AutoTicks, mGraph.Y1Axis.Invert})
-        Assert.Equal({100.0, -10, 12}, {mGraph.Y1Axis.Max, mGraph.Y1Axis.Min, mGraph.Y1Axis.NumTicks})
-        Assert.Equal({"Y1 title", "Y2 title"}, {mGraph.Y1Axis.AxisTitle, mGraph.Y2Axis.AxisTitle})
+        Assert.Equal({100.0, -10, 12, y1Labels}, {mGraph.Y1Axis.Max, mGraph.Y1Axis.Min, mGraph.Y1Axis.NumTicks, mGraph.Y1Axis.NumLabels})
+        Assert.Equal({xTitle, "Y1 title", "Y2 title"}, {mGraph.XAxis.AxisTitle, mGraph.Y1Axis.AxisTitle, mGraph.Y2Axis.AxisTitle})
     End Sub
 
     Private Shared Function Descendants(ByVal parent As Control) As IEnumerable(Of Control)
@@ -158,6 +161,40 @@ Public Class DialogTests
             End Sub
         Assert.False(options.LoadForm(mGraph))
         Assert.Equal("Title", mGraph.GraphTitle)
+    End Sub
+
+    <Fact>
+    Public Sub GraphOptionsReportsAnAxisBoxThatHoldsNoNumber()
+        ' a graph with no series
+        Dim empty As New cGraph
+        empty.Initialise(New Bitmap(600, 400))
+        Dim max = empty.Y1Axis.Max
+        Dim reported As New List(Of String)
+        Dim options As New frmGraphOptions
+        AddHandler options.Shown,
+            Sub()
+                Find(Of ComboBox)(options, "cboAxis").SelectedIndex = 1
+                Find(Of CheckBox)(options, "chkAxisAuto").Checked = False
+                Find(Of TextBox)(options, "txtAxisMax").Text = "ten"
+                Dim timer As New Timer With {.Interval = 100}
+                AddHandler timer.Tick,
+                    Sub()
+                        Dim message = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f IsNot options)
+                        If message Is Nothing Then Return
+                        timer.Stop()
+                        reported.Add(message.Text)
+                        message.Close()
+                    End Sub
+                timer.Start()
+                Find(Of Button)(options, "btnOK").PerformClick()
+                timer.Dispose()
+            End Sub
+
+        Assert.True(options.LoadForm(empty))
+
+        Assert.Equal({"Graph Options"}, reported)
+        Assert.False(empty.Y1Axis.AutoAxis)
+        Assert.Equal(max, empty.Y1Axis.Max)
     End Sub
 
     <Fact>

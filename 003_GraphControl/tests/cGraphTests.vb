@@ -68,6 +68,34 @@ Public Class cGraphTests
         Dim plotRight = CInt(graph.ScaleXPoint(graph.XAxis.Max))
         Assert.True(CountColour(larger, Color.Red, Around(graph.ScaleXPoint(6), graph.ScaleYPoint(40, graph.Y1Axis))) > 0)
         Assert.True(CountColour(larger, Color.Blue, New Rectangle(plotRight + 60, 0, 800, 500)) > 10)
+
+        ' A single bar shown by its symbol alone, named in the legend; a line with no point in the
+        ' X range draws nothing, even after another line.
+        Dim edge As New Bitmap(600, 400)
+        graph = New cGraph
+        graph.Initialise(edge)
+        graph.XAxis.DateAxis = False
+        graph.XAxis.AutoAxis = False
+        graph.XAxis.Max = 10
+        graph.Y1Axis.AutoAxis = False
+        graph.Y1Axis.Max = 10
+        Dim lone = Series("Single", Color.Blue, {2}, {5})
+        lone.SeriesDrawStyle = SeriesStyle.Bar
+        lone.ShowLines = False
+        lone.ShowSymbols = True
+        lone.SymbolLineColour = Color.Orange
+        lone.SymbolFillColour = Color.Orange
+        lone.SymbolSize = 2
+        graph.GraphSeries.Add(lone)
+        graph.GraphSeries.Add(Series("Line", Color.Red, {0, 10}, {1, 1}))
+        graph.GraphSeries.Add(Series("Off", Color.Magenta, {20, 30}, {1, 2}))
+        graph.CalculateAutoInfo()
+        graph.Draw()
+        plotTop = CInt(graph.ScaleYPoint(graph.Y1Axis.Max, graph.Y1Axis))
+        plotBottom = CInt(graph.ScaleYPoint(graph.Y1Axis.Min, graph.Y1Axis))
+        Assert.True(CountColour(edge, Color.Orange, Around(graph.ScaleXPoint(6), graph.ScaleYPoint(5, graph.Y1Axis))) > 4)
+        Assert.Equal(0, CountColour(edge, Color.Magenta, New Rectangle(0, plotTop, 600, plotBottom - plotTop)))
+        Assert.True(CountColour(edge, Color.Black, New Rectangle(0, plotBottom + 40, 200, 400)) > 10)
     End Sub
 
     <Fact>
