@@ -16,11 +16,11 @@ namespace DDF2013
         }
 
         /// <summary>
-        /// Static caches are shared by all instances and threads, so concurrent calls can read a
-        /// log of another duration.
+        /// Each thread keeps its own cache, shared by all instances on that thread, so concurrent
+        /// calls never read a log of another duration.
         /// </summary>
-        private static double _lastDurationHours;
-        private static double _cachedLogDuration;
+        [ThreadStatic] private static double _lastDurationHours;
+        [ThreadStatic] private static double _cachedLogDuration;
 
         /// <summary>
         /// Look up a depth from the matrix of depth-duration-frequency values
@@ -148,7 +148,7 @@ namespace DDF2013
                     // Second estimate: return periods first, then duration.
                     double ret2 = Interpolate(x.Slice(startIndex, 4), rArray, LogDuration(durationHours));
                     // xy might not be the same depending on whether rArray was corrected
-                    if (corrected != correctedR) return corrected ? ret1 : ret2;
+                    if (corrected != correctedR) return corrected ? ret2 : ret1;
                     // use an average of the two values
                     return (ret2 + ret1) / 2;
                 default:

@@ -45,6 +45,25 @@ namespace DDF2013.Tests
         }
 
         [Fact]
+        public void DepthsOfDifferentDurationsOnTwoThreadsStayTheirOwn()
+        {
+            var grid = Grid();
+            double[] durations = { 3, 8 };
+            double[] expected = Array.ConvertAll(durations, d => _calc.DepthFromMatrix(grid, d, 10));
+            int wrong = 0;
+            var threads = Array.ConvertAll(new[] { 0, 1 }, i => new System.Threading.Thread(() =>
+            {
+                var calc = new DDF2013MatrixCalc();
+                for (int n = 0; n < 100000; n++)
+                    if (calc.DepthFromMatrix(grid, durations[i], 10) != expected[i])
+                        System.Threading.Interlocked.Increment(ref wrong);
+            }));
+            Array.ForEach(threads, t => t.Start());
+            Array.ForEach(threads, t => t.Join());
+            Assert.Equal(0, wrong);
+        }
+
+        [Fact]
         public void ReturnPeriodAtAGridDurationInvertsTheDepth()
         {
             var grid = Grid();
