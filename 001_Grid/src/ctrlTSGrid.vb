@@ -168,8 +168,8 @@ Public Class ctrlTSGrid
         ' arrDataSeries must already exist. Only AddDataSeries, ClearDataSeries and the DataSeries
         ' setter create it.
         If Not arrDataSeries.Count = 0 Then
-            dStartDate = CDate(arrDataSeries(0).startdate)
-            dTimeStep = CDbl(arrDataSeries(0).timestep)
+            dStartDate = CDate(arrDataSeries(0).StartDate)
+            dTimeStep = CDbl(arrDataSeries(0).Timestep)
 
             For Each dataSeries In arrDataSeries
                 If dataSeries.StartDate <> dStartDate Then blnAllSeriesHaveSameStartDate = False
@@ -279,7 +279,7 @@ Public Class ctrlTSGrid
                 If dataSeries.SeriesType = Adapter.SeriesType.WaterLevel Then
                     ''Stage Format
                     .Format = mSeriesPrecision
-                ElseIf dataSeries.SeriesType = Adapter.SeriesType.FLOW Then
+                ElseIf dataSeries.SeriesType = Adapter.SeriesType.Flow Then
                     ''Flow Format
                     .Format = mSeriesPrecisionFlow
 
@@ -303,7 +303,7 @@ Public Class ctrlTSGrid
 
                 Dim dr As DataRow
                 dr = dtData.NewRow
-                dr("Interval") = CInt(index + 1)
+                dr("Interval") = index + 1
 
                 ' dataSeries is still the last series from the column loop, and the inner loop
                 ' leaves it there again, so Time always uses the last series' time step.
@@ -334,7 +334,7 @@ Public Class ctrlTSGrid
 
                 Dim dr As DataRow
                 dr = dtData.NewRow
-                dr("Interval") = CInt(index + 1)
+                dr("Interval") = index + 1
                 dr("Time") = HoursToHHMMSS(index * dataSeries.Timestep)
 
                 For Each dataSeries In arrDataSeries
@@ -370,7 +370,7 @@ Public Class ctrlTSGrid
     '''--------------------------------------------------------------------------------
     Public Sub MapTableToData()
         If Not dtData Is Nothing Then
-            Dim index As Long
+            Dim index As Integer
             Dim dr As DataRow
             Dim dataSeries As Adapter.ISeries
 
@@ -379,10 +379,10 @@ Public Class ctrlTSGrid
             ' A fixed date row is written to the point at its date, any other row i to List(i). A
             ' row that showed no point of a series writes nothing back to it.
             For index = 0 To dtData.Rows.Count - 1
-                dr = dtData.Rows(CInt(index))
+                dr = dtData.Rows(index)
                 For Each dataSeries In arrDataSeries
                     If dataSeries.Origin = Adapter.SeriesDataOrigin.Observed Then
-                        Dim i As Integer = CInt(index)
+                        Dim i As Integer = index
                         If mblnFixedDateRows Then i = dataSeries.GetIndexOfDate(DateAdd(DateInterval.Hour, index * dataSeries.Timestep, mStartDate))
                         If i < 0 Or i >= dataSeries.List.Count Then Continue For
                         If Not mblnFixedDateRows And mFixedDates And (dataSeries.List(i).DateTime < mStartDate Or dataSeries.List(i).DateTime > mEndDate) Then Continue For
@@ -517,10 +517,10 @@ Public Class ctrlTSGrid
 
                 For j = 0 To dtData.Columns.Count - 1
 
-                    Dim x As Boolean = Not mblnShowDates And (dtData.Columns(j).ColumnName.Equals("Date") Or dtData.Columns(j).ColumnName.Equals("Interval"))
-                    Dim y As Boolean = mblnShowDates And (dtData.Columns(j).ColumnName.Equals("Time") Or dtData.Columns(j).ColumnName.Equals("Interval"))
+                    Dim hiddenInTimeView As Boolean = Not mblnShowDates And (dtData.Columns(j).ColumnName.Equals("Date") Or dtData.Columns(j).ColumnName.Equals("Interval"))
+                    Dim hiddenInDateView As Boolean = mblnShowDates And (dtData.Columns(j).ColumnName.Equals("Time") Or dtData.Columns(j).ColumnName.Equals("Interval"))
 
-                    If x Or y Then Continue For
+                    If hiddenInTimeView Or hiddenInDateView Then Continue For
 
                     ' col counts only the columns the grid shows, so the skip rules above must
                     ' match the column styles added in MapDataToTable, or cells shift to the wrong
@@ -543,14 +543,13 @@ Public Class ctrlTSGrid
 
         For Each col As DataColumn In dtData.Columns
 
-            Dim x As Boolean = Not mblnShowDates And (col.ColumnName.Equals("Date") Or col.ColumnName.Equals("Interval"))
-            Dim y As Boolean = mblnShowDates And (col.ColumnName.Equals("Time") Or col.ColumnName.Equals("Interval"))
+            Dim hiddenInTimeView As Boolean = Not mblnShowDates And (col.ColumnName.Equals("Date") Or col.ColumnName.Equals("Interval"))
+            Dim hiddenInDateView As Boolean = mblnShowDates And (col.ColumnName.Equals("Time") Or col.ColumnName.Equals("Interval"))
 
-            If x Or y Then Continue For
+            If hiddenInTimeView Or hiddenInDateView Then Continue For
 
             ' For example, "m³/s" becomes "m3/s" in the exported header.
-            Dim s As String = col.Caption.Replace("³", "3")
-            headers.Add(s)
+            headers.Add(col.Caption.Replace("³", "3"))
 
         Next
 
@@ -574,7 +573,7 @@ Public Class ctrlTSGrid
 
     End Sub
 
-    Private Sub ExportThisReturnPeriodToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportToCSVToolStripMenuItem.Click
+    Private Sub ExportToCSVToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportToCSVToolStripMenuItem.Click
 
         SaveFileDialog.Filter = CSV_FILE_FILTER
 
@@ -596,14 +595,14 @@ Public Class ctrlTSGrid
     Private Sub dg_MouseHover(sender As Object, e As EventArgs) Handles dg.MouseHover
         ' Client coordinates of the control are used for the grid's hit test because the grid sits
         ' at (0,0) and is kept the same size in Resize.
-        Dim p As Point = (Me.PointToClient(MousePosition))
+        Dim p As Point = Me.PointToClient(MousePosition)
         Dim iX As Integer = p.X
         Dim iY As Integer = p.Y
-        Dim datagridValue As DataGrid.HitTestInfo = dg.HitTest(iX, iY)
+        Dim hitTestInfo As DataGrid.HitTestInfo = dg.HitTest(iX, iY)
         'HitTestInfo.Column -1 is the row only
-        Dim idx As Integer = datagridValue.Column
+        Dim idx As Integer = hitTestInfo.Column
         ' Row -1 with a column is a header cell. The tooltip shows the full column name there.
-        If (idx > -1) And (datagridValue.Row = -1) Then
+        If (idx > -1) And (hitTestInfo.Row = -1) Then
             'Determine if first column is a date or an Interval
             If mblnShowDates = False Then
                 'Does not show interval/Date column
@@ -653,15 +652,15 @@ Public Class ctrlTSGrid
 
         ' Note: There will be no days in the output and the result is rounded down
 
-        Dim dblDay As Integer
-        Dim dblHour As Integer
-        Dim dblMin As Integer
+        Dim intHours As Integer
+        Dim intMinutes As Integer
+        Dim intSeconds As Integer
         Dim ts As TimeSpan
         ts = TimeSpan.FromHours(hours)
-        dblDay = CInt(Int(ts.TotalHours))
-        dblHour = ts.Minutes
-        dblMin = ts.Seconds
-        Return dblDay.ToString("D2") + ":" + dblHour.ToString("D2") + ":" + dblMin.ToString("D2")
+        intHours = CInt(Int(ts.TotalHours))
+        intMinutes = ts.Minutes
+        intSeconds = ts.Seconds
+        Return intHours.ToString("D2") + ":" + intMinutes.ToString("D2") + ":" + intSeconds.ToString("D2")
     End Function
 #End Region
 
