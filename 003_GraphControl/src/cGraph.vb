@@ -291,7 +291,7 @@ Public Class cGraph
         ' Each section tests whether a given font size will fit, if so the
         ' font size is then incremented by one and tested again.
         Dim u As Long
-        Dim mySize As SizeF, m As SizeF, myFont As Font
+        Dim mySize As SizeF, subTitleArea As SizeF, myFont As Font
         Dim n As Integer
 
         Dim stringFormat As New StringFormat
@@ -322,11 +322,11 @@ Public Class cGraph
             ' set available area for sub title
             If mShowLegend = True And mLegendAtSide = True Then
                 ' there is a side legend so redesign 'printable' area
-                m = New SizeF(CSng(mGraphWidth + mLegendWidth), CSng(mGraphTop / 2))
+                subTitleArea = New SizeF(CSng(mGraphWidth + mLegendWidth), CSng(mGraphTop / 2))
             Else
                 ' no legend at side
                 ' redesign 'printable' area
-                m = New SizeF(CSng(mGraphWidth), CSng(mGraphTop / 2))
+                subTitleArea = New SizeF(CSng(mGraphWidth), CSng(mGraphTop / 2))
             End If
             mGraphSubTitleFont = New Font(mGraphSubTitleFont.FontFamily, mMinimumFontSize, mGraphSubTitleFont.Style)
             ' The loop exits at the first size that overflows and keeps the last one that fitted.
@@ -334,10 +334,10 @@ Public Class cGraph
             ' subtitle keeps the minimum size set just above.
             For u = mMinimumFontSize To CLng(mGraphTitleFont.Size - 2)
                 myFont = New Font(mGraphSubTitleFont.FontFamily, u, mGraphSubTitleFont.Style)
-                ' Measuring inside the layout area m lets the text wrap, so a subtitle too long
+                ' Measuring inside the layout area lets the text wrap, so a subtitle too long
                 ' for one line shows up as extra height.
-                mySize = mGraphics.MeasureString(mGraphSubTitle, myFont, m, stringFormat)
-                If mySize.Height < m.Height And mySize.Width < m.Width Then
+                mySize = mGraphics.MeasureString(mGraphSubTitle, myFont, subTitleArea, stringFormat)
+                If mySize.Height < subTitleArea.Height And mySize.Width < subTitleArea.Width Then
                     mGraphSubTitleFont = myFont
                 Else : Exit For
                 End If
@@ -503,8 +503,8 @@ Public Class cGraph
         ' Finds extremities of X data for whole series
         Dim graphSeries As cGraphSeries
         Dim intervals As ArrayList
-        Dim maxx As Double = System.Double.MaxValue
-        Dim minx As Double = System.Double.MinValue
+        Dim minX As Double = System.Double.MaxValue
+        Dim maxX As Double = System.Double.MinValue
         Dim i As Integer
         ' iterate through the series
         For Each graphSeries In mGraphSeries
@@ -521,22 +521,19 @@ Public Class cGraph
                 If Not intervals Is Nothing Then
                     ' find whether it has the greatest range
                     For i = 0 To intervals.Count - 1
-                        ' maxx starts at Double.MaxValue and keeps smaller values, while minx
-                        ' starts at Double.MinValue and keeps larger ones. After the loop maxx
-                        ' holds the smallest X and minx the largest, and CalculateMaxMin receives
-                        ' them in that order.
-                        If intervals.Item(i) < maxx Then
-                            maxx = intervals.Item(i)
+                        ' minX keeps the smallest X and maxX the largest.
+                        If intervals.Item(i) < minX Then
+                            minX = intervals.Item(i)
                         End If
 
-                        If intervals.Item(i) >= minx Then
-                            minx = intervals.Item(i)
+                        If intervals.Item(i) >= maxX Then
+                            maxX = intervals.Item(i)
                             ' For bar series the stored largest value is one unit above the X that
                             ' set it, so a later X must reach that raised value to replace it. X
                             ' values 5 then 5.5 in a bar series leave 6.
                             If graphSeries.SeriesDrawStyle = SeriesStyle.Bar Then
                                 'This is for the histogram case
-                                minx += 1
+                                maxX += 1
                             End If
                         End If
 
@@ -545,20 +542,20 @@ Public Class cGraph
             End If
         Next
         ' With no plotted X data the largest becomes 1 and the smallest 0.
-        If minx = System.Double.MinValue And maxx = System.Double.MaxValue Then
-            minx = 1.0
-            maxx = 0.0
+        If maxX = System.Double.MinValue And minX = System.Double.MaxValue Then
+            maxX = 1.0
+            minX = 0.0
         End If
         ' CalculateTicks runs against the axis range as it stands before CalculateMaxMin below
         ' updates it.
         mXAxis.CalculateTicks()
         If mXAxis.AutoAxis = True Then
             ' calculate axis extremities from data range
-            mXAxis.CalculateMaxMin(minx, maxx)
+            mXAxis.CalculateMaxMin(maxX, minX)
             ' When the axis is automatic, the date scale is chosen from the data range; a manual
             ' axis calls the overload without data extremes.
             If mXAxis.DateAxis Then
-                mXAxis.CalculateDateScale(minx, maxx)
+                mXAxis.CalculateDateScale(maxX, minX)
             End If
         Else
             If mXAxis.DateAxis Then
@@ -839,7 +836,7 @@ Public Class cGraph
         Dim TickSpacing As Double
         Dim TickInterval As DateInterval
         Dim LabelFormat As String
-        Dim DateCount As DateTime
+        Dim FirstBoundary As DateTime
         If (mXAxis.DateAxis = False) Then
             Dim LabelSpacing As Double
             Dim n As Integer
@@ -888,36 +885,36 @@ Public Class cGraph
                 Case XAxisDateScale.Years
                     TickInterval = DateInterval.Year
                     LabelFormat = "yyyy"
-                    DateCount = New DateTime(DateStart.Year, 1, 1, 0, 0, 0)
+                    FirstBoundary = New DateTime(DateStart.Year, 1, 1, 0, 0, 0)
 
                 Case XAxisDateScale.Months
                     TickInterval = DateInterval.Month
                     LabelFormat = "MMM"
-                    DateCount = New DateTime(DateStart.Year, DateStart.Month, 1, 0, 0, 0)
+                    FirstBoundary = New DateTime(DateStart.Year, DateStart.Month, 1, 0, 0, 0)
                 Case XAxisDateScale.Days
                     TickInterval = DateInterval.Day
                     LabelFormat = "dd"
-                    DateCount = New DateTime(DateStart.Year, DateStart.Month, DateStart.Day, 0, 0, 0)
+                    FirstBoundary = New DateTime(DateStart.Year, DateStart.Month, DateStart.Day, 0, 0, 0)
                 Case XAxisDateScale.Hours
                     TickInterval = DateInterval.Hour
                     LabelFormat = "HH:mm"
-                    DateCount = New DateTime(DateStart.Year, DateStart.Month, DateStart.Day, DateStart.Hour, 0, 0)
+                    FirstBoundary = New DateTime(DateStart.Year, DateStart.Month, DateStart.Day, DateStart.Hour, 0, 0)
             End Select
             Dim i As Integer
             'Date Ticks and labels first pass
             Dim dnDate As Date
             Dim dnLongDate As Double
             Dim dnLongDateNext As Double
-            Dim strTemp As String
-            Dim sht As SizeF
-            ' DateCount is snapped back to the start of the unit containing Min, so the first
+            Dim labelText As String
+            Dim textSize As SizeF
+            ' FirstBoundary is snapped back to the start of the unit containing Min, so the first
             ' boundary may lie before the range. The loop runs to the number of unit boundaries
-            ' between DateCount and DateEnd.
-            For i = 0 To (DateDiff(TickInterval, DateCount, DateEnd))
-                dnDate = DateAdd(TickInterval, i, DateCount)
+            ' between FirstBoundary and DateEnd.
+            For i = 0 To (DateDiff(TickInterval, FirstBoundary, DateEnd))
+                dnDate = DateAdd(TickInterval, i, FirstBoundary)
                 dnLongDate = dnDate.ToOADate
-                dnLongDateNext = DateAdd(TickInterval, i + 1, DateCount).ToOADate
-                ' Ticks fall on unit boundaries counted from DateCount. Only every TickEvery-th
+                dnLongDateNext = DateAdd(TickInterval, i + 1, FirstBoundary).ToOADate
+                ' Ticks fall on unit boundaries counted from FirstBoundary. Only every TickEvery-th
                 ' boundary that lies inside the axis range gets one.
                 If (i Mod mXAxis.TickEvery = 0) AndAlso ((dnLongDate >= mXAxis.Min) And (dnLongDate <= mXAxis.Max)) Then
                     axisTicks(0).Y = (mGraphTop + mGraphHeight)
@@ -933,14 +930,14 @@ Public Class cGraph
                 If ((i Mod mXAxis.LabelEvery = 0)) Then
                     If (TickInterval = DateInterval.Hour) Then
                         If (dnLongDate >= mXAxis.Min) And (dnLongDate <= mXAxis.Max) Then
-                            strTemp = Format(dnDate, LabelFormat)
-                            sht = mGraphics.MeasureString(strTemp, mXAxis.LabelFont)
-                            mGraphics.DrawString(strTemp, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), ScaleXPoint(dnLongDate) - (sht.Width / 2), (mGraphTop + mGraphHeight) + (mGraphBottom / 4) - (sht.Height / 2))
+                            labelText = Format(dnDate, LabelFormat)
+                            textSize = mGraphics.MeasureString(labelText, mXAxis.LabelFont)
+                            mGraphics.DrawString(labelText, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), ScaleXPoint(dnLongDate) - (textSize.Width / 2), (mGraphTop + mGraphHeight) + (mGraphBottom / 4) - (textSize.Height / 2))
                         End If
                     ElseIf ((dnLongDate + dnLongDateNext) / 2 >= mXAxis.Min) And ((dnLongDate + dnLongDateNext) / 2 <= mXAxis.Max) Then
-                        strTemp = Format(dnDate, LabelFormat)
-                        sht = mGraphics.MeasureString(strTemp, mXAxis.LabelFont)
-                        mGraphics.DrawString(strTemp, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), (ScaleXPoint(dnLongDate) + ScaleXPoint(dnLongDateNext)) / 2 - (sht.Width / 2), (mGraphTop + mGraphHeight) + (mGraphBottom / 4) - (sht.Height / 2))
+                        labelText = Format(dnDate, LabelFormat)
+                        textSize = mGraphics.MeasureString(labelText, mXAxis.LabelFont)
+                        mGraphics.DrawString(labelText, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), (ScaleXPoint(dnLongDate) + ScaleXPoint(dnLongDateNext)) / 2 - (textSize.Width / 2), (mGraphTop + mGraphHeight) + (mGraphBottom / 4) - (textSize.Height / 2))
                     End If
                 End If
             Next
@@ -949,15 +946,15 @@ Public Class cGraph
                 Case DateInterval.Day
                     TickInterval = DateInterval.Month
                     LabelFormat = "MMM-yyyy"
-                    DateCount = New DateTime(DateStart.Year, DateStart.Month, 1, 0, 0, 0)
+                    FirstBoundary = New DateTime(DateStart.Year, DateStart.Month, 1, 0, 0, 0)
                 Case DateInterval.Month
                     TickInterval = DateInterval.Year
                     LabelFormat = "yyyy"
-                    DateCount = New DateTime(DateStart.Year, 1, 1, 0, 0, 0)
+                    FirstBoundary = New DateTime(DateStart.Year, 1, 1, 0, 0, 0)
                 Case DateInterval.Hour
                     TickInterval = DateInterval.Day
                     LabelFormat = "dd-MMM-yyyy"
-                    DateCount = New DateTime(DateStart.Year, DateStart.Month, DateStart.Day, 0, 0, 0)
+                    FirstBoundary = New DateTime(DateStart.Year, DateStart.Month, DateStart.Day, 0, 0, 0)
             End Select
 
             ' The second pass marks the next larger unit on a lower row, half the bottom border
@@ -969,10 +966,10 @@ Public Class cGraph
                 ' the plot edge and the label is centred over the visible part. A day scale from
                 ' 20 January to 10 February centres the January label over 20 to 31 January and
                 ' the February label over 1 to 10 February.
-                For i = 0 To DateDiff(TickInterval, DateCount, DateEnd) + 1
-                    dnDate = DateAdd(TickInterval, i, DateCount)
+                For i = 0 To DateDiff(TickInterval, FirstBoundary, DateEnd) + 1
+                    dnDate = DateAdd(TickInterval, i, FirstBoundary)
                     dnLongDate = dnDate.ToOADate
-                    dnLongDateNext = DateAdd(TickInterval, i + 1, DateCount).ToOADate
+                    dnLongDateNext = DateAdd(TickInterval, i + 1, FirstBoundary).ToOADate
                     If (dnLongDate < mXAxis.Min) Then
                         dnLongDate = mXAxis.Min
                     End If
@@ -985,9 +982,9 @@ Public Class cGraph
                     axisTicks(1).X = ScaleXPoint(dnLongDate)
                     mGraphics.DrawLines(axisPen, axisTicks)
                     If ((dnLongDate + dnLongDateNext) / 2 >= mXAxis.Min) And ((dnLongDate + dnLongDateNext) / 2 <= mXAxis.Max) Then
-                        strTemp = Format(dnDate, LabelFormat)
-                        sht = mGraphics.MeasureString(strTemp, mXAxis.LabelFont)
-                        mGraphics.DrawString(strTemp, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), (ScaleXPoint(dnLongDate) + ScaleXPoint(dnLongDateNext)) / 2 - (sht.Width / 2), (mGraphTop + mGraphHeight) + (mGraphBottom / 2) - (sht.Height / 2))
+                        labelText = Format(dnDate, LabelFormat)
+                        textSize = mGraphics.MeasureString(labelText, mXAxis.LabelFont)
+                        mGraphics.DrawString(labelText, mXAxis.LabelFont, New SolidBrush(mXAxis.LabelColour), (ScaleXPoint(dnLongDate) + ScaleXPoint(dnLongDateNext)) / 2 - (textSize.Width / 2), (mGraphTop + mGraphHeight) + (mGraphBottom / 2) - (textSize.Height / 2))
                     End If
                 Next
             End If
@@ -1019,68 +1016,68 @@ Public Class cGraph
         Else    'Date based
             Dim startDate As Date = Date.FromOADate(mXAxis.Min)
             Dim endDate As Date = Date.FromOADate(mXAxis.Max)
-            Dim dim_Date As Date
-            Dim dim_LongDate As Double
+            Dim tickDate As Date
+            Dim tickLongDate As Double
             Dim i As Integer
             If mXAxis.DateScale = XAxisDateScale.Years Then
                 ' Years
                 For i = startDate.Year To endDate.Year
                     ' "01/01/" reads as 1 January whether the culture puts the day or the month
                     ' first.
-                    dim_Date = CDate("01/01/" & i)
-                    dim_LongDate = dim_Date.ToOADate
-                    If dim_LongDate >= mXAxis.Min And dim_LongDate <= mXAxis.Max Then
+                    tickDate = CDate("01/01/" & i)
+                    tickLongDate = tickDate.ToOADate
+                    If tickLongDate >= mXAxis.Min And tickLongDate <= mXAxis.Max Then
                         axisTicks(0).Y = mGraphTop + mGraphHeight
-                        axisTicks(0).X = ScaleXPoint(dim_LongDate)
+                        axisTicks(0).X = ScaleXPoint(tickLongDate)
                         axisTicks(1).Y = (mGraphTop + mGraphHeight) + mXAxisTickWidth
-                        axisTicks(1).X = ScaleXPoint(dim_LongDate)
+                        axisTicks(1).X = ScaleXPoint(tickLongDate)
                         mGraphics.DrawLines(axisPen, axisTicks)
                     End If
                 Next
             ElseIf mXAxis.DateScale = XAxisDateScale.Months Then
                 ' Months
-                Dim dtdim_Date As Date = New Date(startDate.Year, startDate.Month, 1, 0, 0, 0)
+                Dim firstBoundary As Date = New Date(startDate.Year, startDate.Month, 1, 0, 0, 0)
                 ' Boundaries start at the first of Min's month, so the first one may precede Min
                 ' and is then skipped by the range test.
-                Dim maxMonths As Integer = DateDiff(DateInterval.Month, dtdim_Date, endDate)
+                Dim maxMonths As Integer = DateDiff(DateInterval.Month, firstBoundary, endDate)
                 For i = 0 To maxMonths
-                    dim_Date = DateAdd(DateInterval.Month, i, dtdim_Date)
-                    dim_LongDate = dim_Date.ToOADate
-                    If dim_LongDate >= mXAxis.Min And dim_LongDate <= mXAxis.Max Then
+                    tickDate = DateAdd(DateInterval.Month, i, firstBoundary)
+                    tickLongDate = tickDate.ToOADate
+                    If tickLongDate >= mXAxis.Min And tickLongDate <= mXAxis.Max Then
                         axisTicks(0).Y = mGraphTop + mGraphHeight
-                        axisTicks(0).X = ScaleXPoint(dim_LongDate)
+                        axisTicks(0).X = ScaleXPoint(tickLongDate)
                         axisTicks(1).Y = (mGraphTop + mGraphHeight) + mXAxisTickWidth
-                        axisTicks(1).X = ScaleXPoint(dim_LongDate)
+                        axisTicks(1).X = ScaleXPoint(tickLongDate)
                         mGraphics.DrawLines(axisPen, axisTicks)
                     End If
                 Next
             ElseIf mXAxis.DateScale = XAxisDateScale.Days Then
                 ' Days
-                Dim dtdim_Date As Date = New Date(startDate.Year, startDate.Month, startDate.Day, 0, 0, 0)
-                Dim maxDays As Integer = DateDiff(DateInterval.Day, dtdim_Date, endDate)
+                Dim firstBoundary As Date = New Date(startDate.Year, startDate.Month, startDate.Day, 0, 0, 0)
+                Dim maxDays As Integer = DateDiff(DateInterval.Day, firstBoundary, endDate)
                 For i = 0 To maxDays
-                    dim_Date = DateAdd(DateInterval.Day, i, dtdim_Date)
-                    dim_LongDate = dim_Date.ToOADate
-                    If dim_LongDate >= mXAxis.Min And dim_LongDate <= mXAxis.Max Then
+                    tickDate = DateAdd(DateInterval.Day, i, firstBoundary)
+                    tickLongDate = tickDate.ToOADate
+                    If tickLongDate >= mXAxis.Min And tickLongDate <= mXAxis.Max Then
                         axisTicks(0).Y = mGraphTop + mGraphHeight
-                        axisTicks(0).X = ScaleXPoint(dim_LongDate)
+                        axisTicks(0).X = ScaleXPoint(tickLongDate)
                         axisTicks(1).Y = (mGraphTop + mGraphHeight) + mXAxisTickWidth
-                        axisTicks(1).X = ScaleXPoint(dim_LongDate)
+                        axisTicks(1).X = ScaleXPoint(tickLongDate)
                         mGraphics.DrawLines(axisPen, axisTicks)
                     End If
                 Next
             ElseIf mXAxis.DateScale = XAxisDateScale.Hours Then
                 ' Hours
-                Dim dtdim_Date As Date = New Date(startDate.Year, startDate.Month, startDate.Day, startDate.Hour, 0, 0)
-                Dim maxHours As Integer = DateDiff(DateInterval.Hour, dtdim_Date, endDate)
+                Dim firstBoundary As Date = New Date(startDate.Year, startDate.Month, startDate.Day, startDate.Hour, 0, 0)
+                Dim maxHours As Integer = DateDiff(DateInterval.Hour, firstBoundary, endDate)
                 For i = 0 To maxHours
-                    dim_Date = DateAdd(DateInterval.Hour, i, dtdim_Date)
-                    dim_LongDate = dim_Date.ToOADate
-                    If dim_LongDate >= mXAxis.Min And dim_LongDate <= mXAxis.Max Then
+                    tickDate = DateAdd(DateInterval.Hour, i, firstBoundary)
+                    tickLongDate = tickDate.ToOADate
+                    If tickLongDate >= mXAxis.Min And tickLongDate <= mXAxis.Max Then
                         axisTicks(0).Y = mGraphTop + mGraphHeight
-                        axisTicks(0).X = ScaleXPoint(dim_LongDate)
+                        axisTicks(0).X = ScaleXPoint(tickLongDate)
                         axisTicks(1).Y = (mGraphTop + mGraphHeight) + mXAxisTickWidth
-                        axisTicks(1).X = ScaleXPoint(dim_LongDate)
+                        axisTicks(1).X = ScaleXPoint(tickLongDate)
                         mGraphics.DrawLines(axisPen, axisTicks)
                     End If
                 Next
@@ -1178,7 +1175,7 @@ Public Class cGraph
         For i = 0 To axis.NumTicks - 1
             ' calculate numbers and size
             If Not axis.Log Then
-                Dim labelVal As String = DoubleExtensions.RoundToSignificantDigits(axis.Min + (i * TickSpacing), 2)
+                Dim labelVal As String = DoubleExtensions.RoundToSignificantDigits(axis.Min + (i * TickSpacing), Adapter.Precision.GRAPH_AXIS_SIGNIFICANT_DIGITS)
                 Dim labelSize As SizeF = mGraphics.MeasureString(labelVal, axis.LabelFont)
                 Dim labelTop As Double = ScaleYPoint(axis.Min + (i * TickSpacing), axis) - (labelSize.Height / 2)
                 Dim labelRect As RectangleF = New RectangleF(labelStart, labelTop, labelWidth, labelSize.Height)
@@ -2217,8 +2214,7 @@ Public Class cGraph
 
     Public Overridable Function ReturnYValueAtXValue(ByVal x As Double, ByVal seriesNum As Integer) As Double
         ' The nearest X index is used directly as the Y index.
-        Dim newX As Double = ReturnNearestXIntervalAtPoint(x, seriesNum)
-        Return ReturnYValueAtXInterval(CInt(newX), seriesNum)
+        Return ReturnYValueAtXInterval(ReturnNearestXIntervalAtPoint(x, seriesNum), seriesNum)
     End Function
 
 #End Region
