@@ -46,8 +46,7 @@ Public Class cDataSeriesGraph
                 ' an Interval of 3600 gives points one hour apart. The second X list is the point
                 ' index times Timestep.
                 For i As Integer = 0 To tempYList.Count - 1
-                    Dim tempDate As Double = startDate.ToOADate
-                    tempXList.Add(tempDate)
+                    tempXList.Add(startDate.ToOADate)
                     startDate = DateAdd(DateInterval.Second, series.Interval, startDate)
                     tempX2List.Add(i * series.Timestep)
                 Next
@@ -158,8 +157,7 @@ Public Class cDataSeriesGraph
                 Dim startDate As DateTime = series.StartDate
 
                 For i As Integer = 0 To tempYList.Count - 1
-                    Dim tempDate As Double = startDate.ToOADate
-                    tempXList.Add(tempDate)
+                    tempXList.Add(startDate.ToOADate)
                     startDate = DateAdd(DateInterval.Second, series.Interval, startDate)
                     tempX2List.Add(i * series.Timestep)
                 Next
@@ -191,14 +189,14 @@ Public Class cDataSeriesGraph
 
     ''' <summary>
     ''' Derives the axis titles and each series' Y axis from the set of series types present.
-    ''' Rainfall (Area or Column) always goes on Y1. Flow moves to Y2 whenever rainfall, PE or units
-    ''' series exist.
+    ''' Rainfall and antecedent rainfall always go on Y1. Flow moves to Y2 whenever rainfall, PE or
+    ''' soil moisture series exist.
     ''' </summary>
     Private Sub SetGraphAxes()
         Dim graphSeries As cGraphSeries
         Dim rainfall As Boolean = False
-        Dim bar As Boolean = False
-        Dim rainfall2 As Boolean = False
+        Dim soilMoisture As Boolean = False
+        Dim antecedentRainfall As Boolean = False
         Dim PE As Boolean = False
         Dim Flow As Boolean = False
         Dim Level As Boolean = False
@@ -207,9 +205,9 @@ Public Class cDataSeriesGraph
             Select Case s
                 Case SeriesType.Rainfall : rainfall = True
                 Case SeriesType.Flow : Flow = True
-                Case SeriesType.AntecedentRainfall : rainfall2 = True
+                Case SeriesType.AntecedentRainfall : antecedentRainfall = True
                 Case SeriesType.Evaporation : PE = True
-                Case SeriesType.SoilMoisture : bar = True
+                Case SeriesType.SoilMoisture : soilMoisture = True
                 Case SeriesType.WaterLevel : Level = True
             End Select
         Next
@@ -220,7 +218,7 @@ Public Class cDataSeriesGraph
         With mGraph
             'Y axis title
             If Flow = True Then
-                If rainfall = True Or rainfall2 = True Then
+                If rainfall = True Or antecedentRainfall = True Then
                     y2Title = "Flow (cumecs)"
                     If PE = False And Level = False Then
                         y1Title = "Rainfall (mm)"
@@ -232,7 +230,7 @@ Public Class cDataSeriesGraph
                         y1Title = "Rainfall \ PE (mm) \ Water level (m)"
                     End If
                 Else
-                    If PE = False And bar = False Then
+                    If PE = False And soilMoisture = False Then
                         y1Title = "Flow (cumecs)"
                         y2Title = ""
                     Else
@@ -247,7 +245,7 @@ Public Class cDataSeriesGraph
                     End If
                 End If
             Else
-                If rainfall = True Or rainfall2 = True Then
+                If rainfall = True Or antecedentRainfall = True Then
                     y1Title = "Rainfall (mm)"
                     If PE = False And Level = False Then
                         y2Title = ""
@@ -285,21 +283,21 @@ Public Class cDataSeriesGraph
                     graphSeries.SeriesYAxis = YAxisSetting.Y1
                     y1Title = ""
                 Case SeriesType.Flow
-                    If rainfall = True Or rainfall2 = True Or PE = True Or bar = True Then
+                    If rainfall = True Or antecedentRainfall = True Or PE = True Or soilMoisture = True Then
                         graphSeries.SeriesYAxis = YAxisSetting.Y2 'secondary axis
                     Else
                         graphSeries.SeriesYAxis = YAxisSetting.Y1 'primary axis
                     End If
                 Case SeriesType.Evaporation
-                    ' PE moves to Y2 only when there is no flow and rainfall or units occupy Y1.
+                    ' PE moves to Y2 only when there is no flow and rainfall or soil moisture occupy Y1.
                     ' With flow present, PE stays on Y1 next to rainfall.
-                    If (rainfall = True Or rainfall2 = True Or bar = True) And Flow = False Then
+                    If (rainfall = True Or antecedentRainfall = True Or soilMoisture = True) And Flow = False Then
                         graphSeries.SeriesYAxis = YAxisSetting.Y2 'secondary axis
                     Else
                         graphSeries.SeriesYAxis = YAxisSetting.Y1 'primary axis
                     End If
                 Case SeriesType.SoilMoisture
-                    If (rainfall = True Or rainfall2 = True) And Flow = False Then
+                    If (rainfall = True Or antecedentRainfall = True) And Flow = False Then
                         graphSeries.SeriesYAxis = YAxisSetting.Y2 'secondary axis
                     Else
                         graphSeries.SeriesYAxis = YAxisSetting.Y1 'primary axis

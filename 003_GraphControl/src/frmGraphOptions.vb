@@ -212,8 +212,8 @@ Public Class frmGraphOptions
                 End If
                 ' A date axis stores Max and Min as OLE Automation dates. The whole part counts
                 ' days and the fraction is the time of day, so 0.5 is noon.
-                Me.txtAxisMax.Text = Format(Date.FromOADate(CDbl(mAxis.max)), dateformatstring)
-                Me.txtAxisMin.Text = Format(Date.FromOADate(CDbl(mAxis.min)), dateformatstring)
+                Me.txtAxisMax.Text = Format(Date.FromOADate(CDbl(mAxis.Max)), dateformatstring)
+                Me.txtAxisMin.Text = Format(Date.FromOADate(CDbl(mAxis.Min)), dateformatstring)
                 Me.lblAxisTicks.Text = "Tick every..."
                 Me.lblAxisLabels.Text = "Label every..."
                 Me.txtAxisTicks.Text = CStr(mAxis.TickEvery)
@@ -272,11 +272,11 @@ Public Class frmGraphOptions
     Private Sub GetFormToAxisData()
         ' True only for an X axis that is also a date axis. A numeric X axis takes the number
         ' branch below.
-        Dim XAxis As Boolean = False
+        Dim dateAxis As Boolean = False
 
         If mAxis.GetType Is mGraph.XAxis.GetType Then
             If CBool(mAxis.DateAxis) Then
-                XAxis = True
+                dateAxis = True
             End If
         End If
 
@@ -284,7 +284,7 @@ Public Class frmGraphOptions
         mAxis.AutoAxis = Me.chkAxisAuto.Checked
 
         Try
-            If XAxis Then
+            If dateAxis Then
                 ' Text that is not a date leaves Max or Min unchanged. Under the day scale the text
                 ' carries no time, so saving drops the time of day. An OADate of n.75 (18:00) comes
                 ' back as n.0.
@@ -314,7 +314,7 @@ Public Class frmGraphOptions
                 Else
                     mAxis.AutoTicks = False
                     mAxis.NumTicks = CInt(Me.txtAxisTicks.Text)
-                    mAxis.Numlabels = CInt(Me.txtAxisLabels.Text)
+                    mAxis.NumLabels = CInt(Me.txtAxisLabels.Text)
                 End If
 
                 'invert
@@ -558,7 +558,6 @@ Public Class frmGraphOptions
         dlg.AllowFullOpen = True
         dlg.FullOpen = False
         dlg.SolidColorOnly = False
-        dlg.AnyColor = True
         If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.pbLineColour.BackColor = dlg.Color
         End If
@@ -587,18 +586,18 @@ Public Class frmGraphOptions
     Private Sub btnAxisTitleFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAxisTitleFont.Click
         Dim dlg As New FontDialog
 
-        dlg.Font = mAxis.titlefont
+        dlg.Font = mAxis.TitleFont
         If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            mAxis.titlefont = dlg.Font
+            mAxis.TitleFont = dlg.Font
         End If
     End Sub
 
     Private Sub btnAxisTickFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim dlg As New FontDialog
 
-        dlg.Font = mAxis.Labelfont
+        dlg.Font = mAxis.LabelFont
         If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            mAxis.Labelfont = dlg.Font
+            mAxis.LabelFont = dlg.Font
         End If
     End Sub
 
